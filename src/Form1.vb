@@ -80,7 +80,7 @@ Public Class Form1
         ' InStrRev is 1-based. For "C:\Tools\SL.exe" it returns 9, and 9 - 1 = 8 characters gives
         ' "C:\Tools". ChDir makes the relative names ServerLoader.chm and ServerLoader.sav resolve
         ' next to the exe, even when it is started from the Run key.
-        Dim PresentAppPath As String = ApplicationPath.Location.Substring(0, InStrRev(ApplicationPath.Location, "\") - 1)
+        Dim PresentAppPath As String = ApplicationPath.Location.Substring(0, InStrRev(ApplicationPath.Location, Path.DirectorySeparatorChar) - 1)
         ChDir(PresentAppPath)
         Dim sr As StreamReader
         Dim sw As StreamWriter

@@ -1,0 +1,33 @@
+#!/usr/bin/env bash
+# Starts ServerLoader under Mono:  bash run.sh [config.cfg]
+# Builds it and runs its tests:    bash run.sh test
+set -e
+here=$(cd "$(dirname "$0")" && pwd)
+
+# Host preparation. Mono's file-backed registry lacks the per-user Run key that Windows always has,
+# and the Windows DLLs that Form1 declares are replaced by the stand-in in stubs/winapi.c.
+mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
+mkdir -p "$here/stubs/lib"
+for dll in kernel32 advapi32 user32; do
+    gcc -shared -fPIC -o "$here/stubs/lib/lib$dll.so" "$here/stubs/winapi.c"
+done
+export LD_LIBRARY_PATH="$here/stubs/lib${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+
+# Without a display, a virtual one with icewm, which has a tray.
+if [ -z "$DISPLAY" ]; then
+    display=:$((50 + RANDOM % 50))
+    Xvfb "$display" -screen 0 1024x768x24 -nolisten tcp >/dev/null 2>&1 &
+    xvfb=$!
+    trap 'kill $wm $xvfb 2>/dev/null' EXIT
+    export DISPLAY=$display
+    sleep 1
+    icewm >/dev/null 2>&1 &
+    wm=$!
+fi
+
+if [ "$1" = test ]; then
+    dotnet test "$here/tests"
+else
+    dotnet build "$here/src" -c Release -v quiet -nologo
+    mono "$here/src/bin/Release/net48/Template.exe" "$@"
+fi
