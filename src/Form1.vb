@@ -406,7 +406,7 @@ Public Class Form1
 
     Private Sub OpenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem1.Click, TrayIcon.DoubleClick
         WindowState = FormWindowState.Normal
-        ShowInTaskbar = True
+        Show()
         IsShown = True
         TrayIcon.Visible = False
     End Sub
@@ -427,7 +427,7 @@ Public Class Form1
     Private Sub Form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         If IsShown And WindowState = FormWindowState.Minimized Then
             IsShown = False
-            ShowInTaskbar = False
+            Hide()
             TrayIcon.Visible = True
         End If
     End Sub
@@ -724,10 +724,8 @@ ErrorMsg:
             Exit Sub
         End If
         ' Process.ProcessName has no folder or extension. For example "C:\Srv\game.exe" becomes
-        ' "game.exe" and then "game". The cut is at the first dot. A file name with no dot makes
-        ' IndexOf return -1 and Substring throw.
-        NewName = Program1.Substring(Program1.LastIndexOf("\") + 1, Program1.Length - Program1.LastIndexOf("\") - 1)
-        NewName = NewName.Substring(0, NewName.IndexOf("."))
+        ' "game".
+        NewName = Path.GetFileNameWithoutExtension(Program1)
         ' GetProcesses is a snapshot taken once. Each matching instance is checked on its own, so
         ' two instances outside the limits each get killed and each start a new copy.
         For Each hProcess1 In Process.GetProcesses
@@ -777,8 +775,7 @@ ErrorMsg:
         If Program2 = "" Then
             Exit Sub
         End If
-        NewName = Program2.Substring(Program2.LastIndexOf("\") + 1, Program2.Length - Program2.LastIndexOf("\") - 1)
-        NewName = NewName.Substring(0, NewName.IndexOf("."))
+        NewName = Path.GetFileNameWithoutExtension(Program2)
 
         For Each hProcess2 In Process.GetProcesses
             'check to see if process is running
@@ -824,8 +821,7 @@ ErrorMsg:
         If Program3 = "" Then
             Exit Sub
         End If
-        NewName = Program3.Substring(Program3.LastIndexOf("\") + 1, Program3.Length - Program3.LastIndexOf("\") - 1)
-        NewName = NewName.Substring(0, NewName.IndexOf("."))
+        NewName = Path.GetFileNameWithoutExtension(Program3)
 
         For Each hProcess3 In Process.GetProcesses
             'check to see if process is running

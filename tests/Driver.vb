@@ -1,6 +1,23 @@
 Imports System.IO
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test starts from a fresh trial and leaves no monitored program running.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Public Sub New()
+        Fresh()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Fresh()
+    End Sub
+End Class
+
 ''' <summary>
 ''' Starts the program through MyApplication.Main, runs a test's steps inside its message loop, and
 ''' answers the message boxes and file dialogs that it shows, as a user would.
@@ -85,10 +102,17 @@ Module Driver
         Return Messages.LastOrDefault()
     End Function
 
-    ''' <summary>Writes a config file of 21 lines in the order that SaveSettings writes them.</summary>
-    Public Function Config(ByVal Name As String, ByVal ParamArray Lines() As String) As String
+    ''' <summary>
+    ''' Writes a config file of 21 lines, in the order that SaveSettings writes them, with Program
+    ''' in slot 1 and the other slots empty.
+    ''' </summary>
+    Public Function Config(ByVal Name As String, ByVal Program As String, Optional ByVal Interval As String = "3600",
+                           Optional ByVal Start As Boolean = False, Optional ByVal Reboot As Boolean = False,
+                           Optional ByVal Memory As Boolean = False, Optional ByVal MemoryMin As String = "1") As String
         Dim FullName = Path.Combine(Folder, Name)
-        File.WriteAllLines(FullName, Lines)
+        File.WriteAllLines(FullName, New String() {Reboot, "False", "False", Program, "", "", Start, "False", "False",
+                                      Interval, "3600", "3600", Memory, "False", "False",
+                                      MemoryMin, "1", "1", "999999", "999999", "999999"})
         Return FullName
     End Function
 

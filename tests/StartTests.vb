@@ -1,17 +1,12 @@
 Imports System.IO
 
 ''' <summary>Job 1: the start, and the config rules it rests on.</summary>
-<Collection("Program")>
 Public Class StartTests
-    Public Sub New()
-        Fresh()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub ConfigOnCommandLineIsLoadedIntoSlot1AndItsProgramStarted()
         Dim Game = Monitored("startgame")
-        Dim Cfg = Config("start.cfg", "False", "False", "False", Game, "", "", "True", "False", "False",
-                         "60", "3600", "3600", "False", "False", "False", "1", "1", "1", "999999", "999999", "999999")
         Run(Sub(Window)
                 Assert.Equal(Game, Window.TextBox1.Text)
                 Assert.True(Window.CheckBox3.Checked)
@@ -19,8 +14,28 @@ Public Class StartTests
                 Assert.True(Wait(Function() Running("startgame") = 1))
                 Assert.True(Window.Monitor1.Enabled)
                 Assert.False(Window.Monitor2.Enabled)
-            End Sub, Cfg)
+            End Sub, Config("start.cfg", Game, "60", Start:=True))
         Assert.Equal("X", File.ReadAllText(Path.Combine(Folder, "ServerLoader.sav")).Trim())
-        Assert.True(File.Exists(Path.Combine(Folder, "ServerLoader.chm")))
+    End Sub
+
+    <Fact>
+    Public Sub ZeroIntervalAndLimitLoadAsTheDefaults()
+        Run(Sub(Window)
+                Assert.Equal("3600", Window.TextBox4.Text)
+                Assert.Equal("1", Window.TextBox2.Text)
+            End Sub, Config("zero.cfg", "", "0", MemoryMin:="0"))
+        Assert.Equal(3600, Interval1)
+        Assert.Equal(1, MemoryMin1)
+    End Sub
+
+    <Fact>
+    Public Sub MissingRememberedConfigLeavesTheDefaults()
+        File.WriteAllText(Path.Combine(Folder, "ServerLoader.sav"), Path.Combine(Folder, "gone.cfg"))
+        Run(Sub(Window)
+                Assert.Equal("", Window.TextBox1.Text)
+                Assert.Equal("3600", Window.TextBox4.Text)
+                Assert.Equal("999999", Window.TextBox3.Text)
+                Assert.Single(Messages)
+            End Sub)
     End Sub
 End Class

@@ -1,20 +1,19 @@
 Imports System.IO
 
 ''' <summary>Jobs 2 and 3: the shareware trial and the registration.</summary>
-<Collection("Program")>
 Public Class TrialTests
+    Inherits ProgramTest
+
     Private ReadOnly State As String = Path.Combine(Folder, "ServerLoader.reg")
 
-    Public Sub New()
-        Fresh()
-    End Sub
-
     <Fact>
-    Public Sub EachStartShowsTheNoticeAndCountsOneRun()
+    Public Sub EachStartShowsTheNoticeCountsOneRunAndEndsAfter24Hours()
         Run(Sub(Window)
                 Assert.StartsWith("You are running the shareware version", Messages(0))
                 Assert.False(Window.Button3.Enabled)
                 Assert.False(Window.Button4.Enabled)
+                Window.Monitor4.Interval = 100
+                Assert.True(Wait(Function() Window.IsDisposed))
             End Sub)
         Assert.Equal("1", File.ReadAllLines(State)(0))
         Run(Sub(Window) Assert.NotNull(Window))
