@@ -7,10 +7,11 @@ here=$(cd "$(dirname "$0")" && pwd)
 # Host preparation. Mono's file-backed registry lacks the per-user Run key that Windows always has,
 # and the Windows DLLs that Form1 declares are replaced by the stand-in in stubs/winapi.c.
 mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
+# The three names are links to one library, so that they share the token's state.
 mkdir -p "$here/stubs/lib"
-for dll in kernel32 advapi32 user32; do
-    gcc -shared -fPIC -o "$here/stubs/lib/lib$dll.so" "$here/stubs/winapi.c"
-done
+gcc -shared -fPIC -o "$here/stubs/lib/libkernel32.so" "$here/stubs/winapi.c"
+ln -sf libkernel32.so "$here/stubs/lib/libadvapi32.so"
+ln -sf libkernel32.so "$here/stubs/lib/libuser32.so"
 export LD_LIBRARY_PATH="$here/stubs/lib${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 
 # Without a display, a virtual one with icewm, which has a tray.

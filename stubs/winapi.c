@@ -1,9 +1,10 @@
 /*
  * Stand-in for the five Windows API functions that Form1 declares from kernel32, advapi32 and
- * user32, which do not exist under Mono. Built with gcc into libkernel32.so, libadvapi32.so and
- * libuser32.so. The token's part is done for real on a token of this process; ExitWindowsEx never
- * touches the machine: it refuses unless SeShutdownPrivilege is enabled on the token, and otherwise
- * appends a line with the flags it was given to reboot.log in the current directory.
+ * user32, which do not exist under Mono. Built with gcc into libkernel32.so, with libadvapi32.so
+ * and libuser32.so as links to it, so that the process loads it once and its state is shared.
+ * The token's part is done for real on a token of this process; ExitWindowsEx never touches the
+ * machine: it refuses unless SeShutdownPrivilege is enabled on the token, and otherwise appends a
+ * line with the flags it was given to reboot.log in the current directory.
  */
 #include <stdio.h>
 #include <string.h>
