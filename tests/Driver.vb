@@ -29,7 +29,8 @@ Module Driver
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>The file names that the next file dialogs are answered with; Nothing cancels.</summary>
     Public ReadOnly FileAnswers As New Queue(Of String)
-    Private ReadOnly Defaults As Dictionary(Of FieldInfo, Object) = GetType(Settings).GetFields().ToDictionary(Function(f) f, Function(f) f.GetValue(Nothing))
+    ''' <summary>Each setting's starting value.</summary>
+    Public ReadOnly Defaults As Dictionary(Of FieldInfo, Object) = GetType(Settings).GetFields().ToDictionary(Function(f) f, Function(f) f.GetValue(Nothing))
     Private ReadOnly Started As New List(Of String)
     Private WithEvents Answerer As New Timer With {.Interval = 50}
 
@@ -114,6 +115,20 @@ Module Driver
                                       Interval, "3600", "3600", Memory, "False", "False",
                                       MemoryMin, "1", "1", "999999", "999999", "999999"})
         Return FullName
+    End Function
+
+    ''' <summary>A config with a value other than the default in each of the 21 settings.</summary>
+    Public ReadOnly Full As String() = {"True", "True", "True", "/srv/a.exe", "/srv/b.exe", "/srv/c.exe", "True", "True", "True",
+                                        "100", "200", "300", "True", "True", "True", "11", "12", "13", "21", "22", "23"}
+
+    Public Function FullConfig() As String
+        Dim FullName = Path.Combine(Folder, "full.cfg")
+        File.WriteAllLines(FullName, Full)
+        Return FullName
+    End Function
+
+    Public Function Remembered() As String
+        Return File.ReadAllText(Path.Combine(Folder, "ServerLoader.sav")).Trim()
     End Function
 
     ''' <summary>
