@@ -9,6 +9,7 @@ Public Class MonitorTests
         Dim Game = Monitored("my.server")
         Run(Sub(Window)
                 Assert.True(Wait(Function() Running("my.server") = 1))
+                Assert.False(Wait(Function() Running("my.server") > 1, 2))
                 Process.GetProcessesByName("my.server").Single().Kill()
                 Assert.True(Wait(Function() Running("my.server") = 1))
             End Sub, Config("watch.cfg", Game, "1"))
