@@ -723,8 +723,7 @@ ErrorMsg:
         If Program1 = "" Then
             Exit Sub
         End If
-        ' Process.ProcessName has no folder or extension. For example "C:\Srv\game.exe" becomes
-        ' "game".
+        ' Process.ProcessName has no folder or extension. For example "C:\Srv\game.exe" becomes "game".
         NewName = Path.GetFileNameWithoutExtension(Program1)
         ' GetProcesses is a snapshot taken once. Each matching instance is checked on its own, so
         ' two instances outside the limits each get killed and each start a new copy.

@@ -30,6 +30,7 @@ Public Class WindowTests
                 Assert.Equal("23", Window.TextBox3.Text)
                 Window.Button2.PerformClick()
                 Assert.Equal("100", Window.TextBox4.Text)
+                Assert.Single(Messages)
             End Sub, Cfg)
         Assert.Equal(250, Interval2)
         Assert.Equal("250", IO.File.ReadAllLines(Cfg)(10))
