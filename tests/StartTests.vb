@@ -15,7 +15,7 @@ Public Class StartTests
                 Assert.True(Window.Monitor1.Enabled)
                 Assert.False(Window.Monitor2.Enabled)
             End Sub, Config("start.cfg", Game, "60", Start:=True))
-        Assert.Equal("X", File.ReadAllText(Path.Combine(Folder, "ServerLoader.sav")).Trim())
+        Assert.Equal("X", Remembered())
     End Sub
 
     <Fact>
