@@ -275,9 +275,10 @@ Public Class Form1
     ''' <summary>
     ''' Booleans come back from the "True"/"False" text written by SaveSettings. A stored 0 is
     ''' replaced with the same defaults that New uses. An interval of 0 would give Timer.Interval 0,
-    ''' which it does not accept.
+    ''' which it does not accept. A line that does not convert keeps the current value.
     ''' </summary>
     Private Sub OpenSettings()
+        On Error Resume Next
         Dim sr As StreamReader
         sr = File.OpenText(ConfigName)
         Reboot = sr.ReadLine
@@ -367,7 +368,7 @@ Public Class Form1
     End Sub
 
     Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
-        ' The current config is saved before another is chosen. On cancel, the current one is
+        ' The current config is saved before another is chosen. On cancel, the current one, if any, is
         ' reloaded.
         SaveSettings()
         Dim FileName As New OpenFileDialog
@@ -389,7 +390,9 @@ Public Class Form1
         ' Popup is cleared so that loading the Reboot checkbox does not show its message. AddItems
         ' sets it back at the end.
         Popup = False
-        OpenSettings()
+        If ConfigName <> "X" Then
+            OpenSettings()
+        End If
         AddItems()
     End Sub
 
@@ -446,11 +449,13 @@ Public Class Form1
     Private Sub AddCurrentKey(ByVal name As String, ByVal path As String)
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
         key.SetValue(name, path)
+        key.Close()
     End Sub
     Private Sub RemoveCurrentKey(ByVal name As String)
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
         ' False means a missing value raises no error.
         key.DeleteValue(name, False)
+        key.Close()
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
