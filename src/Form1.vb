@@ -681,12 +681,11 @@ ErrorMsg:
     End Sub
 
     Public Sub SystemBoot()
-        Dim retval As Integer
         AdjustToken()
         ' Flags 1 Or 2 Or 4 = 7, a forced reboot: other programs are closed without waiting for
         ' them. ExitWindowsEx needs SeShutdownPrivilege enabled in this process's token, so
-        ' AdjustToken must run first. retval is stored but never read.
-        retval = ExitWindowsEx(EWX_SHUTDOWN Or EWX_REBOOT Or EWX_FORCE, &HFFFF)
+        ' AdjustToken must run first.
+        ExitWindowsEx(EWX_SHUTDOWN Or EWX_REBOOT Or EWX_FORCE, &HFFFF)
     End Sub
 
     ''' <summary>
@@ -723,7 +722,6 @@ ErrorMsg:
     Private Sub Monitor1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor1.Tick
         Dim hProcess1 As Process
         Dim NewName As String
-        Dim Restarted As Process
         Dim IsRunning As Boolean = False
         If Program1 = "" Then
             Exit Sub
@@ -744,7 +742,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess1.Kill()
-                            Restarted = Process.Start(Program1)
+                            Process.Start(Program1)
                         End If
                     End If
                     If hProcess1.WorkingSet64 / 1024 / 1024 > MemoryMax1 Then
@@ -752,7 +750,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess1.Kill()
-                            Restarted = Process.Start(Program1)
+                            Process.Start(Program1)
                         End If
                     End If
                 End If
@@ -763,7 +761,7 @@ ErrorMsg:
             If Reboot = True Then
                 SystemBoot()
             Else
-                Restarted = Process.Start(Program1)
+                Process.Start(Program1)
             End If
         End If
     End Sub
@@ -774,7 +772,6 @@ ErrorMsg:
     Private Sub Monitor2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor2.Tick
         Dim hProcess2 As Process
         Dim NewName As String
-        Dim Restarted As Process
         Dim IsRunning As Boolean = False
         If Program2 = "" Then
             Exit Sub
@@ -791,7 +788,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess2.Kill()
-                            Restarted = Process.Start(Program2)
+                            Process.Start(Program2)
                         End If
                     End If
                     If hProcess2.WorkingSet64 / 1024 / 1024 > MemoryMax2 Then
@@ -799,7 +796,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess2.Kill()
-                            Restarted = Process.Start(Program2)
+                            Process.Start(Program2)
                         End If
                     End If
                 End If
@@ -809,7 +806,7 @@ ErrorMsg:
             If Reboot = True Then
                 SystemBoot()
             Else
-                Restarted = Process.Start(Program2)
+                Process.Start(Program2)
             End If
         End If
     End Sub
@@ -820,7 +817,6 @@ ErrorMsg:
     Private Sub Monitor3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor3.Tick
         Dim hProcess3 As Process
         Dim NewName As String
-        Dim Restarted As Process
         Dim IsRunning As Boolean = False
         If Program3 = "" Then
             Exit Sub
@@ -837,7 +833,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess3.Kill()
-                            Restarted = Process.Start(Program3)
+                            Process.Start(Program3)
                         End If
                     End If
                     If hProcess3.WorkingSet64 / 1024 / 1024 > MemoryMax3 Then
@@ -845,7 +841,7 @@ ErrorMsg:
                             SystemBoot()
                         Else
                             hProcess3.Kill()
-                            Restarted = Process.Start(Program3)
+                            Process.Start(Program3)
                         End If
                     End If
                 End If
@@ -855,7 +851,7 @@ ErrorMsg:
             If Reboot = True Then
                 SystemBoot()
             Else
-                Restarted = Process.Start(Program3)
+                Process.Start(Program3)
             End If
         End If
     End Sub
