@@ -76,11 +76,11 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim ApplicationPath As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        Dim ExecutingAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         ' InStrRev is 1-based. For "C:\Tools\SL.exe" it returns 9, and 9 - 1 = 8 characters gives
         ' "C:\Tools". ChDir makes the relative names ServerLoader.chm and ServerLoader.sav resolve
         ' next to the exe, even when it is started from the Run key.
-        Dim PresentAppPath As String = ApplicationPath.Location.Substring(0, InStrRev(ApplicationPath.Location, Path.DirectorySeparatorChar) - 1)
+        Dim PresentAppPath As String = ExecutingAssembly.Location.Substring(0, InStrRev(ExecutingAssembly.Location, Path.DirectorySeparatorChar) - 1)
         ChDir(PresentAppPath)
         Dim sr As StreamReader
         Dim sw As StreamWriter
@@ -216,15 +216,15 @@ Public Class Form1
     ''' file is rewritten even when the dialog is cancelled.
     ''' </summary>
     Private Sub NewFile()
-        Dim FileName As New SaveFileDialog
+        Dim Dialog As New SaveFileDialog
         Dim sw As StreamWriter
-        FileName.InitialDirectory = CurDir("C")
-        FileName.Filter = "Configuration File (*.cfg)|*.cfg"
-        FileName.FilterIndex = 2
-        FileName.RestoreDirectory = True
-        FileName.OverwritePrompt = False
-        If FileName.ShowDialog() = DialogResult.OK Then
-            ConfigName = FileName.FileName
+        Dialog.InitialDirectory = CurDir("C")
+        Dialog.Filter = "Configuration File (*.cfg)|*.cfg"
+        Dialog.FilterIndex = 2
+        Dialog.RestoreDirectory = True
+        Dialog.OverwritePrompt = False
+        If Dialog.ShowDialog() = DialogResult.OK Then
+            ConfigName = Dialog.FileName
         End If
         sw = File.CreateText("ServerLoader.sav")
         sw.WriteLine(ConfigName)
@@ -371,14 +371,14 @@ Public Class Form1
         ' The current config is saved before another is chosen. On cancel, the current one, if any, is
         ' reloaded.
         SaveSettings()
-        Dim FileName As New OpenFileDialog
+        Dim Dialog As New OpenFileDialog
         Dim sw As StreamWriter
-        FileName.InitialDirectory = CurDir("C")
-        FileName.Filter = "Configuration File (*.cfg)|*.cfg"
-        FileName.FilterIndex = 2
-        FileName.RestoreDirectory = True
-        If FileName.ShowDialog() = DialogResult.OK Then
-            ConfigName = FileName.FileName
+        Dialog.InitialDirectory = CurDir("C")
+        Dialog.Filter = "Configuration File (*.cfg)|*.cfg"
+        Dialog.FilterIndex = 2
+        Dialog.RestoreDirectory = True
+        If Dialog.ShowDialog() = DialogResult.OK Then
+            ConfigName = Dialog.FileName
         End If
         sw = File.CreateText("ServerLoader.sav")
         sw.WriteLine(ConfigName)
@@ -655,15 +655,15 @@ ErrorMsg:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim FileName As New OpenFileDialog
+        Dim Dialog As New OpenFileDialog
 
-        FileName.InitialDirectory = CurDir("C")
-        FileName.Filter = "Applications (*.exe)|*.exe"
-        FileName.FilterIndex = 2
-        FileName.Multiselect = False
-        FileName.RestoreDirectory = True
-        If FileName.ShowDialog() = DialogResult.OK Then
-            TextBox1.Text = FileName.FileName
+        Dialog.InitialDirectory = CurDir("C")
+        Dialog.Filter = "Applications (*.exe)|*.exe"
+        Dialog.FilterIndex = 2
+        Dialog.Multiselect = False
+        Dialog.RestoreDirectory = True
+        If Dialog.ShowDialog() = DialogResult.OK Then
+            TextBox1.Text = Dialog.FileName
         End If
     End Sub
 
@@ -721,18 +721,18 @@ ErrorMsg:
 
     Private Sub Monitor1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor1.Tick
         Dim hProcess1 As Process
-        Dim NewName As String
+        Dim ProgramName As String
         Dim IsRunning As Boolean = False
         If Program1 = "" Then
             Exit Sub
         End If
         ' Process.ProcessName has no folder or extension. For example "C:\Srv\game.exe" becomes "game".
-        NewName = Path.GetFileNameWithoutExtension(Program1)
+        ProgramName = Path.GetFileNameWithoutExtension(Program1)
         ' GetProcesses is a snapshot taken once. Each matching instance is checked on its own, so
         ' two instances outside the limits each get killed and each start a new copy.
         For Each hProcess1 In Process.GetProcesses
             'check to see if process is running
-            If hProcess1.ProcessName = NewName Then
+            If hProcess1.ProcessName = ProgramName Then
                 IsRunning = True
                 If Memory1 = True Then
                     ' WorkingSet64 is in bytes, so dividing twice by 1024 gives MB, the unit of
@@ -771,16 +771,16 @@ ErrorMsg:
     ''' </summary>
     Private Sub Monitor2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor2.Tick
         Dim hProcess2 As Process
-        Dim NewName As String
+        Dim ProgramName As String
         Dim IsRunning As Boolean = False
         If Program2 = "" Then
             Exit Sub
         End If
-        NewName = Path.GetFileNameWithoutExtension(Program2)
+        ProgramName = Path.GetFileNameWithoutExtension(Program2)
 
         For Each hProcess2 In Process.GetProcesses
             'check to see if process is running
-            If hProcess2.ProcessName = NewName Then
+            If hProcess2.ProcessName = ProgramName Then
                 IsRunning = True
                 If Memory2 = True Then
                     If hProcess2.WorkingSet64 / 1024 / 1024 < MemoryMin2 Then
@@ -816,16 +816,16 @@ ErrorMsg:
     ''' </summary>
     Private Sub Monitor3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Monitor3.Tick
         Dim hProcess3 As Process
-        Dim NewName As String
+        Dim ProgramName As String
         Dim IsRunning As Boolean = False
         If Program3 = "" Then
             Exit Sub
         End If
-        NewName = Path.GetFileNameWithoutExtension(Program3)
+        ProgramName = Path.GetFileNameWithoutExtension(Program3)
 
         For Each hProcess3 In Process.GetProcesses
             'check to see if process is running
-            If hProcess3.ProcessName = NewName Then
+            If hProcess3.ProcessName = ProgramName Then
                 IsRunning = True
                 If Memory3 = True Then
                     If hProcess3.WorkingSet64 / 1024 / 1024 < MemoryMin3 Then
