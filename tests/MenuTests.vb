@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Jobs 4 to 9: the About and File menus.</summary>
+''' <summary>The About and File menus.</summary>
 Public Class MenuTests
     Inherits ProgramTest
 

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Jobs 14, 15 and 16: monitoring, the reboot and the tray.</summary>
+''' <summary>Monitoring, the reboot and the tray.</summary>
 Public Class MonitorTests
     Inherits ProgramTest
 

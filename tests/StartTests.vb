@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Job 1: the start, and the config rules it rests on.</summary>
+''' <summary>The start, and the config rules it rests on.</summary>
 Public Class StartTests
     Inherits ProgramTest
 

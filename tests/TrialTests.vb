@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Jobs 2 and 3: the shareware trial and the registration.</summary>
+''' <summary>The shareware trial and the registration.</summary>
 Public Class TrialTests
     Inherits ProgramTest
 

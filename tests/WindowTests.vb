@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs 10 to 13: the controls of the window.</summary>
+''' <summary>The controls of the window.</summary>
 Public Class WindowTests
     Inherits ProgramTest
 
